@@ -22,7 +22,7 @@ Module basGestioneErrore
                 GestioneErroreRest_Y_N = GestioneErroreRest.GestioneErroreRest_Y_N("Programma: DI2024 " & vbCr &
                                                                                     "Rel.: " & GetSetting("DI2024", "Costanti", "Rel", "1.0.0") & vbCr &
                                                                                    "GestioneErrore: " & Dadove & vbCr &
-                                                                                   "Errore: " & Numero & ", " & Descrizione & "")
+                                                                                   "Errore: " & Numero & ", " & Descrizione)
 
                 ' A reply of "N" ends the whole process with End, so the function never returns
                 ' then.
